@@ -68,9 +68,10 @@ Public Class WizardTests
     End Function
 
     ''' <summary>
-    ''' Logs in on the program's first form and picks Book in the file dialog.
+    ''' Logs in on the program's first form, picks Book in the file dialog and gives the wizard
+    ''' that opens.
     ''' </summary>
-    Private Shared Function OpenBook(Book As String) As XLSXtoBD.LoginForm1
+    Private Shared Function OpenBook(Book As String) As XLSXtoBD.Form1
         Dim Login = XLSXtoBD.My.MyProject.Forms.LoginForm1
         Login.Show()
         Login.UsernameTextBox.Text = User
@@ -78,15 +79,14 @@ Public Class WizardTests
         Login.OpenFileDialog1.FileName = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", Book)
         WhenModal(Sub(Dialog) Dialog.AcceptButton.PerformClick())
         Login.OK.PerformClick()
-        Return Login
+        Return Form1Shown()
     End Function
 
     ''' <summary>
     ''' Opens FourSheets.xlsx, deletes its heading row at step 1 and clicks "Дальше" up to Etap.
     ''' </summary>
     Private Shared Function AtStep(Etap As Integer) As XLSXtoBD.Form1
-        OpenBook("FourSheets.xlsx")
-        Dim Wizard = Form1Shown()
+        Dim Wizard = OpenBook("FourSheets.xlsx")
         Wizard.DGExcel.Rows.RemoveAt(0)
         For i = 2 To Etap
             Wizard.BNext.PerformClick()
@@ -100,11 +100,12 @@ Public Class WizardTests
 
     <Fact>
     Sub LoginHandsConnectionAndWorkbookToWizard()
-        Dim Login = OpenBook("FourSheets.xlsx")
+        Dim Login = XLSXtoBD.My.MyProject.Forms.LoginForm1
+        Dim Wizard = OpenBook("FourSheets.xlsx")
         Assert.True(Login.IsDisposed)
         Assert.Contains("User ID=sytevo", Login.Cs)
         Assert.EndsWith("FourSheets.xlsx", Login.NFile)
-        Assert.Equal(Login.Cs, Form1Shown.HozjainTableAdapter.Connection.ConnectionString)
+        Assert.Equal(Login.Cs, Wizard.HozjainTableAdapter.Connection.ConnectionString)
     End Sub
 
     <Fact>
@@ -128,8 +129,7 @@ Public Class WizardTests
 
     <Fact>
     Sub LoadsSheetThreeTrimmedUpToSixColumns()
-        OpenBook("FourSheets.xlsx")
-        Dim Wizard = Form1Shown()
+        Dim Wizard = OpenBook("FourSheets.xlsx")
         Assert.Equal(3D, Wizard.NumList.Value)
         Assert.Equal(Enumerable.Range(1, 9).Select(Function(i) CStr(i)), Column(Wizard.DGExcel, 0))
         Assert.Equal({"1", "Участок", "ФИО", "Телефон", "4", "5", "6", Nothing},
@@ -140,16 +140,14 @@ Public Class WizardTests
 
     <Fact>
     Sub OpensOnLastSheetOfShortWorkbook()
-        OpenBook("TwoSheets.xlsx")
-        Dim Wizard = Form1Shown()
+        Dim Wizard = OpenBook("TwoSheets.xlsx")
         Assert.Equal(2D, Wizard.NumList.Value)
         Assert.Equal({"второй", "из двух"}, {Wizard.DGExcel(1, 0).Value, Wizard.DGExcel(2, 0).Value})
     End Sub
 
     <Fact>
     Sub SheetPickerReloadsGrid()
-        OpenBook("FourSheets.xlsx")
-        Dim Wizard = Form1Shown()
+        Dim Wizard = OpenBook("FourSheets.xlsx")
         Wizard.NumList.Value = 1
         Assert.Equal({"1", "2"}, Column(Wizard.DGExcel, 0))
         Assert.Equal({"Лист", "a b"}, {Wizard.DGExcel(1, 0).Value, Wizard.DGExcel(2, 1).Value})
