@@ -51,8 +51,10 @@ Public Class Form1
         Dim exSheet As Excel.Worksheet = Kniga.Worksheets(NumList.Value)
 
         Try
-            Stroki = exSheet.UsedRange.Rows.Count
-            Stolbci = exSheet.UsedRange.Columns.Count
+            ' The used range may start below row 1 or right of column A; reading from A1 to its end
+            ' keeps every used cell.
+            Stroki = exSheet.UsedRange.Rows.Count + exSheet.UsedRange.Row - 1
+            Stolbci = exSheet.UsedRange.Columns.Count + exSheet.UsedRange.Column - 1
             ' The grid has only six data columns, so at most six sheet columns are read.
             If Stolbci >= 6 Then
                 ProbStrok = 6
@@ -441,8 +443,8 @@ Public Class Form1
 
 
                 Try
-                    Stroki = exSheet.UsedRange.Rows.Count
-                    Stolbci = exSheet.UsedRange.Columns.Count
+                    Stroki = exSheet.UsedRange.Rows.Count + exSheet.UsedRange.Row - 1
+                    Stolbci = exSheet.UsedRange.Columns.Count + exSheet.UsedRange.Column - 1
                     If Stolbci >= 6 Then
                         ProbStrok = 6
                     Else

@@ -79,7 +79,7 @@ End Class
 
 Public Class Worksheet
     ''' <summary>
-    ''' The block from A1 to the last row and column that hold anything.
+    ''' The block from the first to the last row and column that hold anything.
     ''' </summary>
     Public ReadOnly Property UsedRange As Range
     ''' <summary>
@@ -88,8 +88,10 @@ Public Class Worksheet
     Public ReadOnly Property Cells As Range
 
     Friend Sub New(Rows As List(Of Object()), Columns As Integer)
-        UsedRange = New Range(Rows, 1, 1, Rows.Count, Columns, Rows.Count * Columns)
-        Cells = UsedRange
+        Cells = New Range(Rows, 1, 1, Rows.Count, Columns, Rows.Count * Columns)
+        Dim Top = Rows.FindIndex(Function(Row) Row.Any(Function(Value) Value IsNot Nothing)) + 1
+        Dim Left = Rows.Select(Function(Row) Array.FindIndex(Row, Function(Value) Value IsNot Nothing)).Where(Function(Index) Index >= 0).DefaultIfEmpty(0).Min() + 1
+        UsedRange = New Range(Rows, Top, Left, Rows.Count - Top + 1, Columns - Left + 1, (Rows.Count - Top + 1) * (Columns - Left + 1))
     End Sub
 End Class
 
@@ -98,7 +100,12 @@ End Class
 ''' </summary>
 Public Class Range
     Private ReadOnly Sheet As List(Of Object())
-    Private ReadOnly Row, Column, Height, Width As Integer
+    Private ReadOnly Height, Width As Integer
+    ''' <summary>
+    ''' The sheet row and column of the block's first cell.
+    ''' </summary>
+    Public ReadOnly Property Row As Integer
+    Public ReadOnly Property Column As Integer
     ''' <summary>
     ''' How many cells the block holds; for Rows, how many rows, and for Columns, how many columns.
     ''' </summary>

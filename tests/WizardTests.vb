@@ -142,7 +142,9 @@ Public Class WizardTests
     Sub OpensOnLastSheetOfShortWorkbook()
         Dim Wizard = OpenBook("TwoSheets.xlsx")
         Assert.Equal(2D, Wizard.NumList.Value)
-        Assert.Equal({"второй", "из двух"}, {Wizard.DGExcel(1, 0).Value, Wizard.DGExcel(2, 0).Value})
+        ' The sheet's used range is B2:C2; the grid still starts at sheet row 1 and column A.
+        Assert.Equal({"1", "2"}, Column(Wizard.DGExcel, 0))
+        Assert.Equal({"", "второй", "из двух"}, Enumerable.Range(1, 3).Select(Function(i) CStr(Wizard.DGExcel(i, 1).Value)))
     End Sub
 
     <Fact>
