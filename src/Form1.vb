@@ -406,11 +406,13 @@ Public Class Form1
                     Me.Close()
             End Select
 
-            ' An exception in any step is swallowed here, and only the cursor is restored.
             System.Windows.Forms.Cursor.Current = Cursors.Default
 
         Catch ex As Exception
+            ' An exception in any step is told to the user, so a partial import does not pass
+            ' unseen.
             System.Windows.Forms.Cursor.Current = Cursors.Default
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Внимание!")
         End Try
 
     End Sub

@@ -200,6 +200,21 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Sub OwnerTheDatabaseRefusesIsToldAndWizardStays()
+        Dim Told As String = Nothing
+        Dim Wizard = AtStep(3)
+        Wizard.DGExcel(2, 0).Value = New String("Я"c, 256)
+        Wizard.BNext.PerformClick()
+        WhenModal(Sub(Box)
+                      Told = Box.Text
+                      Box.Close()
+                  End Sub)
+        Wizard.BNext.PerformClick()
+        Assert.Equal("Внимание!", Told)
+        Assert.False(Wizard.IsDisposed)
+    End Sub
+
+    <Fact>
     Sub CancelledShorterPlotKeepsFirstTenCharacters()
         Dim Wizard = AtStep(4)
         WhenModal(Sub(Ask) Ask.CancelButton.PerformClick())
