@@ -14,10 +14,10 @@ Public Class Form1
     Dim NazFile As String
     Dim Kniga As Excel.Workbook
     ''' <summary>
-    ''' NumList_ValueChanged reloads the grid only when both Zag and L3 are True.
+    ''' NumList_ValueChanged reloads the grid only when both Zag and ListVybran are True.
     ''' </summary>
     Dim Zag As Boolean = False
-    Dim L3 As Boolean = False
+    Dim ListVybran As Boolean = False
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -46,7 +46,7 @@ Public Class Form1
         End If
         ' Set only after NumList.Value has been adjusted above, so that adjustment does not load
         ' the workbook a second time.
-        L3 = True
+        ListVybran = True
         NumList.Maximum = Kniga.Worksheets.Count
         Dim exSheet As Excel.Worksheet = Kniga.Worksheets(NumList.Value)
 
@@ -430,7 +430,7 @@ Public Class Form1
         Dim i, Stroki, Stolbci, ProbStrok As Integer
         Dim Znach As String
         If Zag Then
-            If L3 Then
+            If ListVybran Then
 
                 ' Removing from the end keeps the remaining indexes valid.
                 For u = DGExcel.RowCount - 1 To 0 Step -1
