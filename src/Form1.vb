@@ -23,7 +23,7 @@ Public Class Form1
 
         Zag = True
 
-        Dim Stroki, Stolbci, ProbStrok, i, j As Integer
+        Dim Stroki, Stolbci, ChitStolbci, i, j As Integer
         Dim Znach As String
 
         Try
@@ -57,9 +57,9 @@ Public Class Form1
             Stolbci = exSheet.UsedRange.Columns.Count + exSheet.UsedRange.Column - 1
             ' The grid has only six data columns, so at most six sheet columns are read.
             If Stolbci >= 6 Then
-                ProbStrok = 6
+                ChitStolbci = 6
             Else
-                ProbStrok = Stolbci
+                ChitStolbci = Stolbci
             End If
 
             ' AllowUserToAddRows is False, so the grid has exactly Stroki rows and row i-1 holds
@@ -70,7 +70,7 @@ Public Class Form1
 
             For i = 1 To Stroki
                 DGExcel(0, i - 1).Value = i
-                For j = 1 To ProbStrok
+                For j = 1 To ChitStolbci
                     If IsNothing(exSheet.Cells(i, j).Value) Then
                         Znach = ""
                     Else
@@ -427,7 +427,7 @@ Public Class Form1
     ''' </summary>
     Private Sub NumList_ValueChanged(sender As Object, e As EventArgs) Handles NumList.ValueChanged
 
-        Dim i, Stroki, Stolbci, ProbStrok As Integer
+        Dim i, Stroki, Stolbci, ChitStolbci As Integer
         Dim Znach As String
         If Zag Then
             If ListVybran Then
@@ -448,16 +448,16 @@ Public Class Form1
                     Stroki = exSheet.UsedRange.Rows.Count + exSheet.UsedRange.Row - 1
                     Stolbci = exSheet.UsedRange.Columns.Count + exSheet.UsedRange.Column - 1
                     If Stolbci >= 6 Then
-                        ProbStrok = 6
+                        ChitStolbci = 6
                     Else
-                        ProbStrok = Stolbci
+                        ChitStolbci = Stolbci
                     End If
 
                     DGExcel.Rows.Add(Stroki)
 
                     For u = 1 To Stroki
                         DGExcel(0, u - 1).Value = u
-                        For i = 1 To ProbStrok
+                        For i = 1 To ChitStolbci
 
                             If IsNothing(exSheet.Cells(u, i).Value) Then
                                 Znach = ""
