@@ -347,7 +347,7 @@ Public Class Form1
                 Case 5
 
                     Dim FioId As Integer
-                    Dim UcKol2 As String
+                    Dim NovUc As String
 
                     'Вносим участки и хозяев в БД
 
@@ -378,11 +378,11 @@ Public Class Form1
                         If Len(DGExcel(UcKol, i).Value) > 10 Then                           'если строка больше 10 символов то делаем еще проверку после удаления пробелов
                             DGExcel(UcKol, i).Value = Replace(DGExcel(UcKol, i).Value, " ", "")
                             If Len(DGExcel(UcKol, i).Value) > 10 Then
-                                UcKol2 = InputBox("Количество символов больше 10! Удалите лишние.", "Внимание!", DGExcel(UcKol, i).Value)
+                                NovUc = InputBox("Количество символов больше 10! Удалите лишние.", "Внимание!", DGExcel(UcKol, i).Value)
                                 ' An empty answer (Cancel) or one still over 10 characters is
                                 ' ignored. The line below then keeps the first 10 characters.
-                                If Not UcKol2 = "" And Len(UcKol2) <= 10 Then
-                                    DGExcel(UcKol, i).Value = UcKol2
+                                If Not NovUc = "" And Len(NovUc) <= 10 Then
+                                    DGExcel(UcKol, i).Value = NovUc
                                 End If
                             End If
                         End If
