@@ -113,7 +113,7 @@ Public Class Form1
     Private Sub BNext_Click(sender As Object, e As EventArgs) Handles BNext.Click
 
         Dim i, FIOkol, UcKol As Integer
-        Dim Col, Vrem As Integer
+        Dim NomHoz, Vrem As Integer
         Dim SvetFlag As Boolean
         Dim FIONaloz As Boolean
         Dim UcNaloz As Boolean
@@ -222,7 +222,7 @@ Public Class Form1
                     Next i
 
                     SvetFlag = False
-                    Col = 1
+                    NomHoz = 1
                     Svet = Color.Cyan
 
                     ' Column 7 gets the group number: 1 for the first name, plus 1 each time the
@@ -238,7 +238,7 @@ Public Class Form1
                     End If
                     For i = 1 To DGExcel.RowCount - 1
                         If DGExcel(FIOkol, i - 1).Value <> DGExcel(FIOkol, i).Value Then
-                            Col = Col + 1
+                            NomHoz = NomHoz + 1
                             SvetFlag = Not (SvetFlag)
                             If SvetFlag Then
                                 Svet = Color.LightCoral
@@ -246,7 +246,7 @@ Public Class Form1
                                 Svet = Color.Cyan
                             End If
                         End If
-                        DGExcel(7, i).Value = Col
+                        DGExcel(7, i).Value = NomHoz
 
                         If Not i = DGExcel.RowCount - 1 Then
                             If DGExcel(FIOkol, i + 1).Value = DGExcel(FIOkol, i).Value Then
@@ -295,13 +295,13 @@ Public Class Form1
                     Tetap.Text = "4. Теперь все правильно? Можно вносить участки и их владельцев в базу данных.             Ваш исходный Excel файл изменения не затрагивают."
 
                     SvetFlag = False
-                    Col = 1
+                    NomHoz = 1
                     Svet = Color.Cyan
                     FIOkol = Convert.ToInt32(NumericFIO.Value)
 
                     ' Column 8 collects each distinct name once, packed from row 0. Each new name
-                    ' goes to row Col before Col is incremented. For A, A, B, B, C, rows 0..2 get
-                    ' A, B, C.
+                    ' goes to row NomHoz before NomHoz is incremented. For A, A, B, B, C, rows 0..2
+                    ' get A, B, C.
                     DGExcel(7, 0).Value = 1
                     DGExcel(8, 0).Value = DGExcel(FIOkol, 0).Value
 
@@ -320,9 +320,9 @@ Public Class Form1
                         DGExcel.Rows(i).DefaultCellStyle.BackColor = Color.White
                         If DGExcel(FIOkol, i - 1).Value <> DGExcel(FIOkol, i).Value Then
 
-                            DGExcel(8, Col).Value = DGExcel(FIOkol, i).Value
+                            DGExcel(8, NomHoz).Value = DGExcel(FIOkol, i).Value
 
-                            Col = Col + 1
+                            NomHoz = NomHoz + 1
                             SvetFlag = Not (SvetFlag)
                             If SvetFlag Then
                                 Svet = Color.LightCoral
@@ -330,7 +330,7 @@ Public Class Form1
                                 Svet = Color.Cyan
                             End If
                         End If
-                        DGExcel(7, i).Value = Col
+                        DGExcel(7, i).Value = NomHoz
 
                         If Not i = DGExcel.RowCount - 1 Then
                             If DGExcel(FIOkol, i + 1).Value = DGExcel(FIOkol, i).Value Then
