@@ -113,7 +113,7 @@ Public Class Form1
     Private Sub BNext_Click(sender As Object, e As EventArgs) Handles BNext.Click
 
         Dim i, FIOkol, UcKol As Integer
-        Dim NomHoz, Vrem As Integer
+        Dim NomHoz As Integer
         Dim SvetFlag As Boolean
         Dim FIONaloz As Boolean
         Dim UcNaloz As Boolean
@@ -190,9 +190,8 @@ Public Class Form1
                     End If
 
                     'Удаляем строки где не заполнена ячейка ФИО
-                    Vrem = DGExcel.RowCount - 1
                     ' Walks backwards so RemoveAt does not shift rows not yet visited.
-                    For i = Vrem To 0 Step -1
+                    For i = DGExcel.RowCount - 1 To 0 Step -1
                         ' An empty owner becomes "НЕТ", so such rows are kept and grouped as one
                         ' owner.
                         If Len(DGExcel(FIOkol, i).Value) = 0 Then
