@@ -115,7 +115,6 @@ Public Class Form1
         Dim i, FIOkol, UcKol As Integer
         Dim NomHoz As Integer
         Dim SvetFlag As Boolean
-        Dim FIONaloz As Boolean
         Dim UcNaloz As Boolean
         Dim Svet As Color
 
@@ -197,13 +196,6 @@ Public Class Form1
                         If Len(DGExcel(FIOkol, i).Value) = 0 Then
                             DGExcel(FIOkol, i).Value = "НЕТ"
                         End If
-                        If HozjainTableAdapter.CountFIO(DGExcel(FIOkol, i).Value) Then
-
-                            FIONaloz = True
-                        Else
-                            FIONaloz = False
-                        End If
-
                         If UcastkiTableAdapter.CountNomUc(DGExcel(UcKol, i).Value) Then
 
                             UcNaloz = True
