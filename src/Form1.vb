@@ -382,8 +382,6 @@ Public Class Form1
 
                         If Not IsDBNull(DGExcel(UcKol, i).Value) And Not IsNothing(DGExcel(UcKol, i).Value) And Not DGExcel(UcKol, i).Value Is "" Then
 
-                            FioId = 0
-
                             ' Plots already in the database are skipped. A new plot gets the Id of
                             ' the owner named in its row.
                             If UcastkiTableAdapter.CountNomUc(DGExcel(UcKol, i).Value) = 0 Then
